@@ -93,13 +93,11 @@ Partial Class Form1
         'ToolStripMenuItem2
         '
         Me.ToolStripMenuItem2.Name = "ToolStripMenuItem2"
-        Me.ToolStripMenuItem2.SettingsKey = "Form1.ToolStripMenuItem2"
         Me.ToolStripMenuItem2.Text = "Save Icon As.."
         '
         'ToolStripMenuItem3
         '
         Me.ToolStripMenuItem3.Name = "ToolStripMenuItem3"
-        Me.ToolStripMenuItem3.SettingsKey = "Form1.ToolStripMenuItem3"
         Me.ToolStripMenuItem3.Text = "Open New Icon"
         '
         'TextBox2
