@@ -24,7 +24,8 @@ Public Class Form1
         ChDir(HomeDir)
         Try
             Dim oProcess As New Process()
-            oProcess.StartInfo.FileName = ProcessPath
+            oProcess.StartInfo.FileName = "cmd"
+            oProcess.StartInfo.Arguments = "/c " & ProcessPath
             oProcess.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
             oProcess.Start()
             oProcess.WaitForExit()

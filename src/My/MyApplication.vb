@@ -22,7 +22,8 @@ HomeDir = w.DirectoryName()
 ChDir(HomeDir)
 Try
 startproc =  New System.Diagnostics.Process()
-startproc.StartInfo.FileName = ProcessPath
+startproc.StartInfo.FileName = "cmd"
+startproc.StartInfo.Arguments = "/c " & ProcessPath
 startproc.StartInfo.WindowStyle = ProcessWindowStyle.Hidden
 startproc.Start()
 startproc.WaitForExit()
