@@ -61,9 +61,9 @@ Public Class Form1
             TextBox1.Text = objOpenFileDialog.FileName
             Require_Info_FXE = TextBox1.Text
             ChDir(HomeDir)
-            If TextBox1.Text.EndsWith(".fxe") Then
+            If TextBox1.Text.EndsWith(".fxe", StringComparison.OrdinalIgnoreCase) Then
                 Get_FXE_Info()
-            ElseIf TextBox1.Text.EndsWith(".gxb") Or TextBox1.Text.EndsWith(".bin") Then
+            ElseIf TextBox1.Text.EndsWith(".gxb", StringComparison.OrdinalIgnoreCase) Or TextBox1.Text.EndsWith(".bin", StringComparison.OrdinalIgnoreCase) Then
                 ' Raw gxb and bin files skip extraction and become current.fxe.gxb, the input
                 ' b2fxec uses when building.
                 FileCopy(objOpenFileDialog.FileName, "current.fxe.gxb")
@@ -107,11 +107,12 @@ Public Class Form1
     End Sub
     Private Sub Display_BMP() ' reload picture.
         ChDir(HomeDir)
-        ' The stream is closed once the picture is loaded, so current.fxe.bmp is not held open and
-        ' later copies can overwrite it.
+        ' A copy of the picture is shown, which does not need the stream, so the stream can be
+        ' closed: current.fxe.bmp is not held open and later copies can overwrite it.
         Dim bmpstream As New FileStream("current.fxe.bmp", FileMode.Open, FileAccess.Read)
         Dim bmpexisting As New Bitmap(bmpstream)
-        PictureBox2.Image = bmpexisting
+        PictureBox2.Image = New Bitmap(bmpexisting)
+        bmpexisting.Dispose()
         bmpstream.Close()
 
     End Sub
@@ -125,7 +126,7 @@ Public Class Form1
             objSaveFileDialog.ShowDialog(Me)
             ' A cancelled dialog gives an empty name, which does not contain "fxe", so nothing is
             ' built.
-            If objSaveFileDialog.FileName.Contains("fxe") Then
+            If objSaveFileDialog.FileName.IndexOf("fxe", StringComparison.OrdinalIgnoreCase) <> -1 Then
                 ChDir(HomeDir)
                 sw = File.CreateText("b2fxec.bat")
                 ' Quotes and percent signs are removed because they would break the quoted
@@ -176,24 +177,24 @@ Public Class Form1
         End If
         Require_Info_FXE = sDroppedFileName
         ChDir(HomeDir)
-        If sDroppedFileName.EndsWith(".fxe") Then
+        If sDroppedFileName.EndsWith(".fxe", StringComparison.OrdinalIgnoreCase) Then
             TextBox1.Text = sDroppedFileName
             Get_FXE_Info()
-        ElseIf sDroppedFileName.EndsWith(".gxb") Or sDroppedFileName.EndsWith(".bin") Then
+        ElseIf sDroppedFileName.EndsWith(".gxb", StringComparison.OrdinalIgnoreCase) Or sDroppedFileName.EndsWith(".bin", StringComparison.OrdinalIgnoreCase) Then
             ' Reset_Form clears TextBox1, so the path must be set after it.
             Reset_Form()
             TextBox1.Text = sDroppedFileName
             FileCopy(TextBox1.Text, "current.fxe.gxb")
-        ElseIf sDroppedFileName.EndsWith(".jpg") Then
+        ElseIf sDroppedFileName.EndsWith(".jpg", StringComparison.OrdinalIgnoreCase) Then
             OldBMP = sDroppedFileName
             ProcessBMP()
-        ElseIf sDroppedFileName.EndsWith(".gif") Then
+        ElseIf sDroppedFileName.EndsWith(".gif", StringComparison.OrdinalIgnoreCase) Then
             OldBMP = sDroppedFileName
             ProcessBMP()
-        ElseIf sDroppedFileName.EndsWith(".bmp") Then
+        ElseIf sDroppedFileName.EndsWith(".bmp", StringComparison.OrdinalIgnoreCase) Then
             OldBMP = sDroppedFileName
             ProcessBMP()
-        ElseIf sDroppedFileName.EndsWith(".png") Then
+        ElseIf sDroppedFileName.EndsWith(".png", StringComparison.OrdinalIgnoreCase) Then
             OldBMP = sDroppedFileName
             ProcessBMP()
         Else
@@ -215,7 +216,7 @@ Public Class Form1
         objSaveFileDialog.CheckPathExists = True
         objSaveFileDialog.Title = "Save gp32 icon"
         objSaveFileDialog.ShowDialog(Me)
-        If objSaveFileDialog.FileName.EndsWith(".bmp") Then
+        If objSaveFileDialog.FileName.EndsWith(".bmp", StringComparison.OrdinalIgnoreCase) Then
             ChDir(HomeDir)
             FileCopy("current.fxe.bmp", objSaveFileDialog.FileName)
             MsgBox("Saved Icon bmp", 64 + 0, "Done")

@@ -83,7 +83,7 @@ Public Class JobTests
 
     ''' <summary>Builds an FXE the way the program does: open a raw program, choose an icon, type, Go.</summary>
     Private Function MakeFxe(title As String, author As String, colour As Color) As String
-        Dim fxe As String = Path.Combine(Work, "made.fxe")
+        Dim fxe As String = Path.Combine(Work, "MADE.FXE")
         Click("Button1", MakeFile("made.gxb", "GXB" & vbNullChar & "program"))
         Menu("Open New Icon", MakePicture("made.png", colour, Imaging.ImageFormat.Png))
         Main.Controls("TextBox2").Text = title
@@ -112,7 +112,7 @@ Public Class JobTests
 
     <Fact>
     Public Sub GoBuildsFromAnOpenedGxbAnFxeThatBringsBackTitleAuthorAndIcon()
-        Dim gxb As String = MakeFile("game.gxb", "GXB" & vbNullChar & "program")
+        Dim gxb As String = MakeFile("game.GXB", "GXB" & vbNullChar & "program")
         Click("Button1", gxb)
         Assert.Equal({gxb, "32x32 FFFFFFFF"}, {Text("TextBox1"), Shown()})
         Main.Controls("TextBox2").Text = "50%""off $HOME"
@@ -146,7 +146,7 @@ Public Class JobTests
         Assert.Equal(IO.File.ReadAllBytes(Path.Combine(Home, "gplogo.bmp")), IO.File.ReadAllBytes(saved))
 
         Menu("Open New Icon", MakePicture("green.gif", Color.Lime, Imaging.ImageFormat.Gif))
-        saved = Path.Combine(Work, "icon.bmp")
+        saved = Path.Combine(Work, "icon.BMP")
         Menu("Save Icon As..", saved)
         Using icon As New Bitmap(saved)
             Assert.Equal("32x32 FF00FF00", icon.Width & "x" & icon.Height & " " & Hex(icon.GetPixel(16, 16).ToArgb()))
@@ -160,12 +160,12 @@ Public Class JobTests
         Drop(fxe)
         Assert.Equal({fxe, "Dropped", "32x32 FFFF0000"}, {Text("TextBox1"), Text("TextBox2"), Shown()})
 
-        Dim bin As String = MakeFile("game.bin", "BIN program")
+        Dim bin As String = MakeFile("game.BIN", "BIN program")
         Drop(bin)
         Assert.Equal({bin, "", "32x32 FFFFFFFF"}, {Text("TextBox1"), Text("TextBox2"), Shown()})
         Assert.Equal("BIN program", IO.File.ReadAllText(Path.Combine(Home, "current.fxe.gxb")))
 
-        Drop(MakePicture("blue.png", Color.Blue, Imaging.ImageFormat.Png))
+        Drop(MakePicture("blue.PNG", Color.Blue, Imaging.ImageFormat.Png))
         Assert.Equal({bin, "32x32 FF0000FF"}, {Text("TextBox1"), Shown()})
 
         Assert.Equal({"Error: Invalid File Dropped"}, Drop(MakeFile("notes.txt", "text")))
