@@ -3,7 +3,7 @@ Imports System.Reflection
 ''' <summary>
 ''' Answers the dialogs that the program opens while a test drives it, as a user would. Under Mono a
 ''' message box and a file dialog are managed forms shown modally on the test's own thread, where
-''' this timer goes on ticking. A file dialog gets the next of the paths given (Nothing cancels it);
+''' this timer goes on ticking. A file dialog gets the next of the paths given;
 ''' a message box is noted in Messages as "caption: text" and closed.
 ''' </summary>
 Public Class Dialogs
@@ -28,10 +28,6 @@ Public Class Dialogs
                 Continue For
             End If
             Dim path As String = Paths.Dequeue()
-            If path Is Nothing Then
-                dialog.Close()
-                Continue For
-            End If
             Dim controls As Control.ControlCollection = dialog.Controls
             controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = path
             controls.OfType(Of Button)().First(Function(b) b.Text.Contains("Open") OrElse b.Text.Contains("Save")).PerformClick()
