@@ -81,7 +81,7 @@ Public Class Form1
         If File.Exists("current.fxe.raw") And File.Exists("current.fxe.bmp") Then
         Else
             Reset_Form()
-            MsgBox("unfxe.exe did not complete sucessfully", 64 + 0, "Oh Dear")
+            MsgBox("unfxe.exe did not complete sucessfully", MsgBoxStyle.Information, "Oh Dear")
             ShellandWait("clean.bat")
             Exit Sub
         End If
@@ -140,11 +140,11 @@ Public Class Form1
                 ' files are kept.
                 If File.Exists("finished.fxe") Then
                 Else
-                    MsgBox("b2fxec did not complete sucessfully", 64 + 0, "Oh Dear")
+                    MsgBox("b2fxec did not complete sucessfully", MsgBoxStyle.Information, "Oh Dear")
                     Exit Sub
                 End If
                 FileCopy("finished.fxe", objSaveFileDialog.FileName)
-                MsgBox("Saved new fxe", 64 + 0, "Done")
+                MsgBox("Saved new fxe", MsgBoxStyle.Information, "Done")
                 ShellandWait("clean.bat") 'clean up temporary files
             End If
         End If
@@ -198,7 +198,7 @@ Public Class Form1
             OldBMP = sDroppedFileName
             ProcessBMP()
         Else
-            MsgBox("Invalid File Dropped", 64 + 0, "Error")
+            MsgBox("Invalid File Dropped", MsgBoxStyle.Information, "Error")
             Reset_Form()
         End If
     End Sub
@@ -219,7 +219,7 @@ Public Class Form1
         If objSaveFileDialog.FileName.EndsWith(".bmp", StringComparison.OrdinalIgnoreCase) Then
             ChDir(HomeDir)
             FileCopy("current.fxe.bmp", objSaveFileDialog.FileName)
-            MsgBox("Saved Icon bmp", 64 + 0, "Done")
+            MsgBox("Saved Icon bmp", MsgBoxStyle.Information, "Done")
         End If
     End Sub
 
