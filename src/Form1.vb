@@ -31,8 +31,7 @@ Public Class Form1
             oProcess.WaitForExit()
             oProcess.Close()
         Catch
-            Dim msg As String = "SAW: Could not start process " & ProcessPath
-            MessageBox.Show(msg, "Error")
+            MessageBox.Show("SAW: Could not start process " & ProcessPath, "Error")
         End Try
     End Sub
 
